@@ -9,7 +9,7 @@ Partial Public Class Form1
     ''' This checks the hardware-access service and DLL, scans for the chip, then loads its current
     ''' settings unless the tool is running in demo mode.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'First we handle putting the program version in the window title, and adding tooltips
         Me.Text = "XIO2001 Performance Tuner version " & System.Reflection.Assembly.GetExecutingAssembly().GetName().Version().ToString()
@@ -332,7 +332,7 @@ Partial Public Class Form1
     Public Sub Set_Request_Count_Limit(ByVal New_Value As Byte)
         If DEMO_MODE Then Exit Sub
 
-        TextBox6.AppendText("[" & Now.TimeOfDay.ToString & "]  Set_Request_Count_Limit @ PCI 0xE8 : 0x" & New_Value.ToString("X2") & vbNewLine)
+        TextBox6.AppendText("[" & Now.TimeOfDay.ToString & "]  Set_Request_Count_Limit @ PCI 0xE9 : 0x" & New_Value.ToString("X2") & vbNewLine)
         WritePciByte(Bus_Number, Device_Number, 0, &HE9, New_Value)
     End Sub
 
@@ -388,7 +388,7 @@ Partial Public Class Form1
         If DEMO_MODE Then Exit Sub
 
         Dim Current_Value As Byte
-        Current_Value = ReadPciByte(Bus_Number, Device_Number, 0, &HE8)
+        Current_Value = ReadPciByte(Bus_Number, Device_Number, 0, &HE8) And &HF
 
         If Current_Value > 7 Then
             TrackBar2.Value = 7
@@ -440,14 +440,49 @@ Partial Public Class Form1
         TrackBar4.Value = Current_Value
     End Sub
 
+    'Each track bar hands its new value to its Set_ routine, once the form has been loaded
+    Private Sub TrackBar_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar1.ValueChanged, TrackBar2.ValueChanged, TrackBar3.ValueChanged, TrackBar4.ValueChanged, TrackBar5.ValueChanged
+        If Form_Loading Then Exit Sub
+
+        If sender Is TrackBar1 Then Set_Cache_Timer_Transfer_Limit(TrackBar1.Value)
+        If sender Is TrackBar2 Then Set_Request_Length_Limit(TrackBar2.Value)
+        If sender Is TrackBar3 Then Set_Request_Count_Limit(TrackBar3.Value)
+        If sender Is TrackBar4 Then Set_Cache_Timer_Lower_Limit(TrackBar4.Value)
+        If sender Is TrackBar5 Then Set_Cache_Timer_Upper_Limit(TrackBar5.Value)
+    End Sub
+
 
     'SECTION C - SUBSECTION 1
     'CLOCK CONTROL
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
+    Public Sub Update_Clock_Control()
+        If DEMO_MODE Then Exit Sub
+
+        Dim Current_Value As Byte
+        Current_Value = ReadPciByte(Bus_Number, Device_Number, 0, &HD8)
+
+        'Bits 0 to 6 of 0xD8 map to checkboxes 1 to 7
+        CheckBox1.Checked = (Current_Value And &H1) <> 0
+        CheckBox2.Checked = (Current_Value And &H2) <> 0
+        CheckBox3.Checked = (Current_Value And &H4) <> 0
+        CheckBox4.Checked = (Current_Value And &H8) <> 0
+        CheckBox5.Checked = (Current_Value And &H10) <> 0
+        CheckBox6.Checked = (Current_Value And &H20) <> 0
+        CheckBox7.Checked = (Current_Value And &H40) <> 0
+    End Sub
+
+    Public Sub Set_Clock_Control()
+        If DEMO_MODE Then Exit Sub
+        'While the boxes are loaded one by one, 0xD8 would get half-loaded values
+        If Form_Loading Then Exit Sub
+
+        Button6_Click(Button6, EventArgs.Empty)
+    End Sub
+
+    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged, CheckBox2.CheckedChanged, CheckBox3.CheckedChanged, CheckBox4.CheckedChanged, CheckBox5.CheckedChanged, CheckBox6.CheckedChanged
         If DEMO_MODE Then Exit Sub
 
         ' CheckedChanged also fires when Checked is set from code, so any code that changes
-        ' CheckBox1 outside demo mode reaches Set_Clock_Control.
+        ' CheckBox1 to CheckBox6 outside demo mode reaches Set_Clock_Control.
         Set_Clock_Control()
     End Sub
 
@@ -485,7 +520,7 @@ Partial Public Class Form1
         End Select
     End Sub
 
-    Private Sub TextBox8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox8.KeyPress
         Select Case Asc(e.KeyChar)
             Case 48 To 57, 97 To 102, 65 To 70, 8, 3, 24, 22
             Case Else
@@ -508,8 +543,14 @@ Partial Public Class Form1
 
     'SECTION B - SUBSECTION 5
     'SSVID/SSID
+    Public Sub Update_SSID()
+        If DEMO_MODE Then Exit Sub
 
-    Private Sub RadioButton8_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        TextBox7.Text = ReadPciWord(Bus_Number, Device_Number, 0, &H46).ToString("X4")
+        TextBox8.Text = ReadPciWord(Bus_Number, Device_Number, 0, &H44).ToString("X4")
+    End Sub
+
+    Private Sub RadioButton8_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton8.CheckedChanged
         If RadioButton8.Checked = True Then
             ComboBox1.Enabled = True
         Else
@@ -517,7 +558,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub RadioButton6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton6.CheckedChanged
         If RadioButton6.Checked = True Then
             ComboBox2.Enabled = True
             ComboBox3.Enabled = True
@@ -527,7 +568,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub RadioButton9_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton9_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton9.CheckedChanged
         If RadioButton9.Checked = True Then
             ComboBox4.Enabled = True
             ComboBox5.Enabled = True
@@ -537,7 +578,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
         ' Index 0 clears ComboBox3's selection as well as disabling it.
         If ComboBox2.SelectedIndex = 0 Then
             ComboBox3.Enabled = False
@@ -643,7 +684,7 @@ Jump_Start1:
 
     End Sub
 
-    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         If DEMO_MODE Then Exit Sub
 
         ' The button stays disabled during the 256 reads so a second click cannot start another
@@ -682,7 +723,7 @@ Jump_Start1:
         ListView1.Items.Item(0).Selected = True
     End Sub
 
-    Private Sub ListView1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ListView1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
         If DEMO_MODE Then Exit Sub
 
         Dim item As ListViewItem = Nothing
@@ -721,7 +762,7 @@ Jump_Start1:
         Next
     End Sub
 
-    Private Sub TextBox11_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox11_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox11.KeyPress
         Select Case Asc(e.KeyChar)
             Case 48 To 57, 97 To 102, 65 To 70, 8, 3, 24, 22
             Case Else
@@ -729,23 +770,23 @@ Jump_Start1:
         End Select
     End Sub
 
-    Private Sub TextBox11_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox11_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox11.TextChanged
         If DEMO_MODE Then Exit Sub
 
         Dim BYTE_Value As Byte
-        Console.WriteLine("In TEXTBOX2.CHANGED")
-        If IsNumeric("&H" & TextBox2.Text) = False Then
-            TextBox2.Text = ""
+        Console.WriteLine("In TEXTBOX11.CHANGED")
+        If IsNumeric("&H" & TextBox11.Text) = False Then
+            TextBox11.Text = ""
         Else
-            Select Case TextBox2.TextLength
+            Select Case TextBox11.TextLength
                 Case 3
                 Case 2, 1
-                    BYTE_Value = CType(Trim$(CStr(CByte(Byte.Parse(TextBox2.Text, NumberStyles.HexNumber)))), Byte)
+                    BYTE_Value = CType(Trim$(CStr(CByte(Byte.Parse(TextBox11.Text, NumberStyles.HexNumber)))), Byte)
                 Case 0
             End Select
         End If
     End Sub
-    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
         If DEMO_MODE Then Exit Sub
 
         Dim item As ListViewItem = Nothing
