@@ -215,25 +215,25 @@ Partial Class Form1
         Me.GroupBox4.Controls.Add(Me.Label6)
         '
         Me.TextBox7 = New System.Windows.Forms.TextBox
-        Me.TextBox7.Location = New System.Drawing.Point(100, 20)
+        Me.TextBox7.Location = New System.Drawing.Point(90, 20)
         Me.TextBox7.Size = New System.Drawing.Size(60, 20)
         Me.TextBox7.MaxLength = 4
         Me.GroupBox4.Controls.Add(Me.TextBox7)
         '
         Me.Panel1 = New System.Windows.Forms.Panel
-        Me.Panel1.Location = New System.Drawing.Point(170, 18)
-        Me.Panel1.Size = New System.Drawing.Size(130, 24)
+        Me.Panel1.Location = New System.Drawing.Point(150, 18)
+        Me.Panel1.Size = New System.Drawing.Size(154, 24)
         Me.GroupBox4.Controls.Add(Me.Panel1)
         '
         Me.RadioButton12 = New System.Windows.Forms.RadioButton
         Me.RadioButton12.Location = New System.Drawing.Point(0, 2)
-        Me.RadioButton12.AutoSize = True
+        Me.RadioButton12.Size = New System.Drawing.Size(80, 20)
         Me.RadioButton12.Text = "EEPROM"
         Me.Panel1.Controls.Add(Me.RadioButton12)
         '
         Me.RadioButton13 = New System.Windows.Forms.RadioButton
-        Me.RadioButton13.Location = New System.Drawing.Point(66, 2)
-        Me.RadioButton13.AutoSize = True
+        Me.RadioButton13.Location = New System.Drawing.Point(80, 2)
+        Me.RadioButton13.Size = New System.Drawing.Size(80, 20)
         Me.RadioButton13.Text = "Register"
         Me.Panel1.Controls.Add(Me.RadioButton13)
         '
@@ -244,25 +244,25 @@ Partial Class Form1
         Me.GroupBox4.Controls.Add(Me.Label7)
         '
         Me.TextBox8 = New System.Windows.Forms.TextBox
-        Me.TextBox8.Location = New System.Drawing.Point(100, 60)
+        Me.TextBox8.Location = New System.Drawing.Point(90, 60)
         Me.TextBox8.Size = New System.Drawing.Size(60, 20)
         Me.TextBox8.MaxLength = 4
         Me.GroupBox4.Controls.Add(Me.TextBox8)
         '
         Me.Panel2 = New System.Windows.Forms.Panel
-        Me.Panel2.Location = New System.Drawing.Point(170, 58)
-        Me.Panel2.Size = New System.Drawing.Size(130, 24)
+        Me.Panel2.Location = New System.Drawing.Point(150, 58)
+        Me.Panel2.Size = New System.Drawing.Size(154, 24)
         Me.GroupBox4.Controls.Add(Me.Panel2)
         '
         Me.RadioButton14 = New System.Windows.Forms.RadioButton
         Me.RadioButton14.Location = New System.Drawing.Point(0, 2)
-        Me.RadioButton14.AutoSize = True
+        Me.RadioButton14.Size = New System.Drawing.Size(80, 20)
         Me.RadioButton14.Text = "EEPROM"
         Me.Panel2.Controls.Add(Me.RadioButton14)
         '
         Me.RadioButton15 = New System.Windows.Forms.RadioButton
-        Me.RadioButton15.Location = New System.Drawing.Point(66, 2)
-        Me.RadioButton15.AutoSize = True
+        Me.RadioButton15.Location = New System.Drawing.Point(80, 2)
+        Me.RadioButton15.Size = New System.Drawing.Size(80, 20)
         Me.RadioButton15.Text = "Register"
         Me.Panel2.Controls.Add(Me.RadioButton15)
         '
