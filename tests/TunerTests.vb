@@ -37,6 +37,7 @@ Public Class TunerTests
         Dim Before = Tuning.Select(Function(o) ReadPciByte(7, 12, 0, o)).ToArray()
         Start()
 
+        Assert.StartsWith("XIO2001 Performance Tuner version 1.0.0.0", Tuner.Text)
         Assert.Contains("Texas Instruments XIO2001 Found! [BUS: 7 | DEV: 12]", Tuner.TextBox6.Text)
         Assert.Equal(ReadPciWord(7, 12, 0, &H46).ToString("X4"), Tuner.TextBox7.Text)
         Assert.Equal(ReadPciWord(7, 12, 0, &H44).ToString("X4"), Tuner.TextBox8.Text)
