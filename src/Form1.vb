@@ -774,7 +774,7 @@ Jump_Start1:
         If DEMO_MODE Then Exit Sub
 
         Dim BYTE_Value As Byte
-        Console.WriteLine("In TEXTBOX11.CHANGED")
+        Console.WriteLine("In TEXTBOX2.CHANGED")
         If IsNumeric("&H" & TextBox11.Text) = False Then
             TextBox11.Text = ""
         Else
