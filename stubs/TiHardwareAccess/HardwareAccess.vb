@@ -38,12 +38,12 @@ Public Class HardwareAccess
 
     ''' <summary>Reads Size (1, 2 or 4) bytes of configuration space at Offset.</summary>
     Public Shared Function ReadPciConfig(ByVal Bus As Integer, ByVal Device As Integer, ByVal Func As Integer, ByVal Offset As Integer, ByVal Size As Integer) As UInt32
+        If Not IsChip(Bus, Device, Func) Then Return UInt32.MaxValue >> (32 - 8 * Size)
         Dim Value As UInt32 = 0
         For i As Integer = Size - 1 To 0 Step -1
             Dim Data As Byte = Config(Offset + i)
             'Bit 3 of 0xB3: EEPROM attached; bit 5 (busy) stays clear
             If Offset + i = &HB3 Then Data = If(Environment.GetEnvironmentVariable("TIHWACCESS_STANDIN_EEPROM") = "none", 0, 8)
-            If Not IsChip(Bus, Device, Func) Then Data = &HFF
             Value = (Value << 8) Or Data
         Next
         Return Value
