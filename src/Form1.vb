@@ -775,7 +775,7 @@ Jump_Start1:
 
         Dim BYTE_Value As Byte
         Console.WriteLine("In TEXTBOX2.CHANGED")
-        If IsNumeric("&H" & TextBox11.Text) = False Then
+        If Byte.TryParse(TextBox11.Text, NumberStyles.HexNumber, Nothing, BYTE_Value) = False Then
             TextBox11.Text = ""
         Else
             Select Case TextBox11.TextLength
@@ -809,9 +809,8 @@ Jump_Start1:
         DataFromEEPROM = 0
 
         WriteData = Byte.Parse(Data, NumberStyles.HexNumber)
-        ' AddrText is the three hex digits copied from the list. Byte.Parse raises
-        ' OverflowException for a value above FF in either field, and FormatException for non-hex
-        ' text.
+        ' AddrText is the three hex digits copied from the list, and TextBox11_TextChanged keeps
+        ' only a text that Byte.Parse reads as one byte, so neither parse fails.
         Addr = Byte.Parse(AddrText, NumberStyles.HexNumber)
 
         Write_EEPROM_Byte(Addr, WriteData)

@@ -142,8 +142,11 @@ Public Class TunerTests
             Assert.True(Typed.Handled)
             Assert.False(Hex.Handled)
         Next
-        Tuner.TextBox11.Text = "zz"
-        Assert.Equal("", Tuner.TextBox11.Text)
+        'Pasted text that is not one byte in hex is cleared
+        For Each Pasted In {"zz", "+1", "1FF"}
+            Tuner.TextBox11.Text = Pasted
+            Assert.Equal("", Tuner.TextBox11.Text)
+        Next
     End Sub
 
     'Moves one byte through the chip's EEPROM controller: 0xA0 in 0xB2 stores, 0xA1 loads
