@@ -602,18 +602,15 @@ Partial Public Class Form1
         ' is taken from 0xB0 only after the busy bit clears.
         WritePciByte(Bus_Number, Device_Number, 0, &HB2, &HA1)
 
-Jump_Start1:
+Poll_Busy:
 
         ' The counter is raised before it is tested against 0x14, so at most 19 polls run. With
         ' the 0.4 ms pause inside each busy poll, the timeout comes after roughly 7.6 ms plus PCI
         ' access time.
-        EEPROM_Timeout_Value = CType(EEPROM_Timeout_Value + 1, Byte)
-        If CType(EEPROM_Timeout_Value, UInt32) < CType(&H14, UInt32) Then
+        EEPROM_Timeout_Value = EEPROM_Timeout_Value + 1
+        If EEPROM_Timeout_Value < &H14 Then
 
-            Select Case (EEPROM_Busy() = False)
-                Case False
-                    GoTo Jump_Start1
-            End Select
+            If EEPROM_Busy() Then GoTo Poll_Busy
 
         Else
             'Timeout Reached
@@ -622,7 +619,7 @@ Jump_Start1:
             ' On timeout the caller gets 0xFF, which looks the same as a stored 0xFF. A message
             ' box is shown for each byte that times out, so a full list reload can raise up to 256
             ' of them.
-            Return (CByte(&HFF))
+            Return &HFF
         End If
 
         Current_Value = ReadPciByte(Bus_Number, Device_Number, 0, &HB0)
@@ -649,7 +646,7 @@ Jump_Start1:
     ''' Bit 5 of 0xB3 is the busy flag. A busy result also waits 0.4 ms, which paces the polling
     ''' loop in Read_EEPROM_Byte.
     ''' </summary>
-    Public Function EEPROM_Busy()
+    Public Function EEPROM_Busy() As Boolean
         Dim EEPROM_Busy_Value As Byte
         EEPROM_Busy_Value = &H0
         EEPROM_Busy_Value = ReadPciByte(Bus_Number, Device_Number, 0, &HB3)
