@@ -778,7 +778,7 @@ Poll_Busy:
             Select Case TextBox11.TextLength
                 Case 3
                 Case 2, 1
-                    BYTE_Value = CType(Trim$(CStr(CByte(Byte.Parse(TextBox11.Text, NumberStyles.HexNumber)))), Byte)
+                    BYTE_Value = Byte.Parse(TextBox11.Text, NumberStyles.HexNumber)
                 Case 0
             End Select
         End If
