@@ -771,7 +771,7 @@ Poll_Busy:
         If DEMO_MODE Then Exit Sub
 
         Dim BYTE_Value As Byte
-        Console.WriteLine("In TEXTBOX2.CHANGED")
+        Console.WriteLine("In TEXTBOX11.CHANGED")
         If Byte.TryParse(TextBox11.Text, NumberStyles.HexNumber, Nothing, BYTE_Value) = False Then
             TextBox11.Text = ""
         Else
