@@ -637,7 +637,7 @@ Poll_Busy:
         WritePciByte(Bus_Number, Device_Number, 0, &HB1, Addr)
         WritePciByte(Bus_Number, Device_Number, 0, &HB0, Data)
         WritePciByte(Bus_Number, Device_Number, 0, &HB2, &HA0)
-        mS_Wait((10 * 2))
+        mS_Wait(20)
         Application.DoEvents()
 
     End Sub
