@@ -252,10 +252,8 @@ Partial Public Class Form1
         If DEMO_MODE Then Exit Sub
 
         Dim Current_Value As Byte
-        Dim Default_Value As Byte
         Dim New_CCM_Value As Byte
 
-        Default_Value = ReadPciByte(Bus_Number, Device_Number, 0, &HE8)
         Current_Value = ReadPciByte(Bus_Number, Device_Number, 0, &HE8)
 
         ' Any New_Value other than 0, 1 or 2 leaves New_CCM_Value at 0, so the whole byte is
@@ -265,13 +263,13 @@ Partial Public Class Form1
                 ' Each case clears one of bits 7:6 and sets the other, so the pair ends as 10, 01
                 ' or 00. For example, 0x45 with mode 2 gives 0x45 And 0xBF = 0x05, then Or 0x80 =
                 ' 0x85.
-                New_CCM_Value = Default_Value And &HBF
+                New_CCM_Value = Current_Value And &HBF
                 New_CCM_Value = New_CCM_Value Or &H80
             Case 1
-                New_CCM_Value = Default_Value And &H7F
+                New_CCM_Value = Current_Value And &H7F
                 New_CCM_Value = New_CCM_Value Or &H40
             Case 0
-                New_CCM_Value = Default_Value And &H3F
+                New_CCM_Value = Current_Value And &H3F
                 New_CCM_Value = New_CCM_Value Or &H0
         End Select
 
