@@ -698,22 +698,22 @@ Poll_Busy:
     Public Sub Update_EEPROM_Listview()
         If DEMO_MODE Then Exit Sub
 
-        Dim Starter As Integer = 0
+        Dim Addr As Integer = 0
         Dim EEPROM_Data As Byte = &H0
 
         'First, disable ListView and start adding items
         ListView1.BeginUpdate()
         'Now we do the loop...
-        For Starter = 0 To 255
+        For Addr = 0 To 255
             ' The address column is ten spaces plus three hex digits and "h", such as "0FFh".
             ' Refresh_ListView trims it and takes the first three characters, so both formats must
             ' change together.
-            ListView1.Items.Add("          " & Starter.ToString("X3") & "h")
-            EEPROM_Data = Read_EEPROM_Byte(Starter)
-            ' Items(Starter) assumes the list was empty on entry, so that row index equals EEPROM
+            ListView1.Items.Add("          " & Addr.ToString("X3") & "h")
+            EEPROM_Data = Read_EEPROM_Byte(Addr)
+            ' Items(Addr) assumes the list was empty on entry, so that row index equals EEPROM
             ' address; Button8 clears it first.
-            ListView1.Items(Starter).SubItems.Add(EEPROM_Data.ToString("X2") & "h")
-        Next Starter
+            ListView1.Items(Addr).SubItems.Add(EEPROM_Data.ToString("X2") & "h")
+        Next Addr
         ListView1.EndUpdate()
         ListView1.Items.Item(0).Selected = True
     End Sub
