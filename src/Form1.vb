@@ -646,7 +646,6 @@ Poll_Busy:
     ''' </summary>
     Public Function EEPROM_Busy() As Boolean
         Dim EEPROM_Busy_Value As Byte
-        EEPROM_Busy_Value = &H0
         EEPROM_Busy_Value = ReadPciByte(Bus_Number, Device_Number, 0, &HB3)
         If (EEPROM_Busy_Value And &H20) = &H20 Then
             mS_Wait(0.4)
@@ -789,7 +788,6 @@ Poll_Busy:
         Dim AddrText As String = Nothing
         Dim Data As String = Nothing
         Dim WriteData As Byte = 0
-        Dim DataFromEEPROM As Byte = 0
 
 
         If TextBox11.TextLength = 0 Then Exit Sub
@@ -801,15 +799,12 @@ Poll_Busy:
         AddrText = AddrText.Substring(0, 3)
         Data = TextBox11.Text
 
-        DataFromEEPROM = 0
-
         WriteData = Byte.Parse(Data, NumberStyles.HexNumber)
         ' AddrText is the three hex digits copied from the list, and TextBox11_TextChanged keeps
         ' only a text that Byte.Parse reads as one byte, so neither parse fails.
         Addr = Byte.Parse(AddrText, NumberStyles.HexNumber)
 
         Write_EEPROM_Byte(Addr, WriteData)
-        item = Nothing
         For Each item In ListView1.SelectedItems
             ' The row shows the value that was written, not a read-back from the EEPROM.
             item.SubItems(1).Text = WriteData.ToString("X2") & "h"
