@@ -113,12 +113,12 @@ Partial Public Class Form1
             Vendor_ID_Check = ReadPciDword(Bus_Number, Device_Number, 0, 0)
             ' A config read where no device answers returns all ones, so FFFFFFFF means the stored
             ' bus and device no longer point at a device.
-            If Vendor_ID_Check.ToString("X8").ToUpper = "FFFFFFFF" Then
+            If Vendor_ID_Check.ToString("X8") = "FFFFFFFF" Then
                 MessageBox.Show("There was a bus parsing error. The tuner will now exit...", "XIO2001 Performance Tuner [FF]", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Me.Close()
             End If
 
-            If Vendor_ID_Check.ToString("X8").ToUpper = "00000000" Then
+            If Vendor_ID_Check.ToString("X8") = "00000000" Then
                 MessageBox.Show("There was a bus parsing error. The tuner will now exit...", "XIO2001 Performance Tuner [00]", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Me.Close()
             End If
@@ -183,7 +183,7 @@ Partial Public Class Form1
                 ' vendor ID in its lower 16, so one read checks both. The scan stops at the first
                 ' match and reads only function 0, so with two chips the one with the lowest bus
                 ' and device number is used.
-                If ReadPciDword(Bus_Iterator, Device_Iterator, Function_Iterator, 0).ToString("X8").ToUpper = "8240104C" Then
+                If ReadPciDword(Bus_Iterator, Device_Iterator, Function_Iterator, 0).ToString("X8") = "8240104C" Then
                     TextBox6.AppendText("Texas Instruments XIO2001 Found! [BUS: " & Bus_Iterator & " | DEV: " & Device_Iterator & "]" & vbNewLine)
                     Bus_Number = Bus_Iterator
                     Device_Number = Device_Iterator
